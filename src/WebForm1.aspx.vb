@@ -108,7 +108,9 @@ Public Class WebForm1
     ''' </summary>
     Private Sub lstWishList_SelectedIndexChanged(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles lstWishList.SelectedIndexChanged
         'Add the selected item from the WishList to the Buy List
-        lstBuyList.Items.Add(lstWishList.SelectedItem)
+        ' A copy, since the wish list's own item is selected and a second pick would give the buy list
+        ' two selected items, which a single-selection list box refuses to render.
+        lstBuyList.Items.Add(New System.Web.UI.WebControls.ListItem(lstWishList.SelectedItem.Text, lstWishList.SelectedItem.Value))
     End Sub
 
     Private Sub cvSN_ServerValidate(ByVal source As System.Object, ByVal args As System.Web.UI.WebControls.ServerValidateEventArgs) Handles cvSN.ServerValidate

@@ -1,0 +1,56 @@
+Public Class WebForm1Tests
+    Implements IClassFixture(Of Site)
+
+    Private ReadOnly Site As Site
+
+    Public Sub New(site As Site)
+        Me.Site = site
+    End Sub
+
+    <Fact>
+    Public Sub OpeningThePageListsTheWishes()
+        Call New Page(Site.Url).Add("Globe", "11")
+        Assert.Contains("Globe", New Page(Site.Url).List("lstWishList"))
+    End Sub
+
+    <Fact>
+    Public Sub AddingTwoProductsListsBothAndClearsTheBoxes()
+        Dim page As New Page(Site.Url)
+        page.Add("Lamp", "21")
+        page.Add("Desk", "22")
+        Assert.Contains("Lamp", page.List("lstWishList"))
+        Assert.Contains("Desk", page.List("lstWishList"))
+        Assert.Equal("", page.Text("txtProductName"))
+        Assert.Equal("", page.Text("txtProductSN"))
+    End Sub
+
+    <Theory>
+    <InlineData("", "31", "The product name is required.")>
+    <InlineData("Chair", "", "The serial number is required.")>
+    <InlineData("Chair", "12a", "The serial number must be numeric.")>
+    Public Sub AnInvalidProductShowsTheSummaryAndAddsNothing(name As String, serialNumber As String, message As String)
+        Dim before = New Page(Site.Url).List("lstWishList")
+        Dim page As New Page(Site.Url)
+        page.Add(name, serialNumber)
+        Assert.Contains(message, page.Summary())
+        Assert.Equal(before, New Page(Site.Url).List("lstWishList"))
+    End Sub
+
+    <Fact>
+    Public Sub PickingWishesAddsThemToTheBuyList()
+        Dim page As New Page(Site.Url)
+        page.Add("Bike", "41")
+        page.Add("Kite", "42")
+        page.Pick("41")
+        page.Pick("42")
+        Assert.Equal({"Bike", "Kite"}, page.List("lstBuyList"))
+    End Sub
+
+    <Fact>
+    Public Sub TheWishListIsReadBackFromTheFileAfterARestart()
+        Call New Page(Site.Url).Add("Tent", "51")
+        Site.Stop()
+        Site.Start()
+        Assert.Contains("Tent", New Page(Site.Url).List("lstWishList"))
+    End Sub
+End Class

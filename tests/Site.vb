@@ -43,7 +43,7 @@ Public Class Site
     End Sub
 
     Public Sub [Stop]()
-        Server.Kill(True)
+        Process.Start("kill", Server.Id.ToString()).WaitForExit()
         Server.WaitForExit()
     End Sub
 
@@ -53,7 +53,8 @@ Public Class Site
 End Class
 
 ''' <summary>
-''' The page as a browser holds it: each post carries back the hidden fields of the last page.
+''' The page as a browser holds it: each post carries back the hidden fields and the list boxes'
+''' selected items of the last page.
 ''' </summary>
 Public Class Page
     Private Shared ReadOnly Client As New HttpClient()
@@ -70,6 +71,10 @@ Public Class Page
         Dim form As New Dictionary(Of String, String)
         For Each m As Match In Regex.Matches(Html, "<input type=""hidden"" name=""([^""]*)"" id=""[^""]*"" value=""([^""]*)""")
             form(m.Groups(1).Value) = WebUtility.HtmlDecode(m.Groups(2).Value)
+        Next
+        For Each m As Match In Regex.Matches(Html, "<select name=""([^""]*)"".*?</select>", RegexOptions.Singleline)
+            Dim selected = Regex.Match(m.Value, "<option selected=""selected"" value=""([^""]*)""")
+            If selected.Success Then form(m.Groups(1).Value) = selected.Groups(1).Value
         Next
         For i = 0 To fields.Length - 1 Step 2
             form(fields(i)) = fields(i + 1)

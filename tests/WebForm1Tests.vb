@@ -29,8 +29,8 @@ Public Class WebForm1Tests
     <InlineData("Chair", "", "The serial number is required.")>
     <InlineData("Chair", "12a", "The serial number must be numeric.")>
     Public Sub AnInvalidProductShowsTheSummaryAndAddsNothing(name As String, serialNumber As String, message As String)
-        Dim before = New Page(Site.Url).List("lstWishList")
         Dim page As New Page(Site.Url)
+        Dim before = page.List("lstWishList")
         page.Add(name, serialNumber)
         Assert.Contains(message, page.Summary())
         Assert.Equal(before, New Page(Site.Url).List("lstWishList"))

@@ -75,16 +75,17 @@ Public Class WebForm1
         Dim voBinFileAccess As FileStream
         Dim voProductsFromFile As WishList
 
-        ' Any failure here, such as a missing or unreadable file, gives an empty list, so the
-        ' first run starts with no wishes.
+        ' Only a missing file gives an empty list, so the first run starts with no wishes. A file that
+        ' cannot be read is an error, so that an add does not save over the wishes it holds.
         Try
             voBinFileAccess = New FileStream(MapPath("WishList.bin"), _
                                               FileMode.Open)
             voProductsFromFile = CType(voSerializer.Deserialize(voBinFileAccess), _
                                                         WishList)
-            voBinFileAccess.Close()
-        Catch e As Exception
+        Catch e As FileNotFoundException
             voProductsFromFile = New WishList
+        Finally
+            If Not voBinFileAccess Is Nothing Then voBinFileAccess.Close()
         End Try
         Return voProductsFromFile
     End Function

@@ -6,11 +6,12 @@ Public Class Site
     Implements IDisposable
 
     Private ReadOnly Root As String = FindRoot(AppContext.BaseDirectory)
+    Public ReadOnly WishListFile As String = IO.Path.Combine(Root, "src", "WishList.bin")
     Private Server As Process
     Public Url As String
 
     Public Sub New()
-        IO.File.Delete(IO.Path.Combine(Root, "src", "WishList.bin"))
+        IO.File.Delete(WishListFile)
         Start()
     End Sub
 

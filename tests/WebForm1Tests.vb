@@ -51,6 +51,14 @@ Public Class WebForm1Tests
         Call New Page(Site.Url).Add("Tent", "51")
         Site.Stop()
         Site.Start()
-        Assert.Contains("Tent", New Page(Site.Url).List("lstWishList"))
+        Dim page As New Page(Site.Url)
+        Assert.Contains("Tent", page.List("lstWishList"))
+        ' An add fails, and does not save over a file that cannot be read.
+        Dim saved = IO.File.ReadAllBytes(Site.WishListFile)
+        Dim damaged = saved.Take(50).ToArray()
+        IO.File.WriteAllBytes(Site.WishListFile, damaged)
+        Assert.Throws(Of HttpRequestException)(Sub() page.Add("Sofa", "52"))
+        Assert.Equal(damaged, IO.File.ReadAllBytes(Site.WishListFile))
+        IO.File.WriteAllBytes(Site.WishListFile, saved)
     End Sub
 End Class

@@ -8,6 +8,10 @@ Imports System.Runtime.Serialization.Formatters.Binary
 Public Class WebForm1
     Inherits System.Web.UI.Page
 
+    ' Requests run at the same time on several threads, but the cached list and WishList.bin are
+    ' shared by all of them, so reading, adding to and saving the wish list take turns.
+    Private Shared m_oWishLock As New Object
+
 #Region " Web Form Designer Generated Code "
 
     'This call is required by the Web Form Designer.
@@ -39,15 +43,17 @@ Public Class WebForm1
             Dim voWishListToCache As WishList 'Note that this object is declared here because you need to clear out the reference to the
             'current object - otherwise there is the possibility that the new object will keep the data in memory from the previous object.
             'Therefore, to ensure that this doesn't happen, create the class with a scope of local level.
-            voWishListToCache = CType(Cache("Products"), WishList)
-            ' The cache entry may have been removed or never set, so the file is read instead.
-            If voWishListToCache Is Nothing Then
-                voWishListToCache = Me.GetWishes
-            End If
-            voWishListToCache.Add(voOneProduct)
-            ' Saving before UnCache puts the new list in the cache, so the list box then shows the
-            ' added item.
-            Me.SaveWishes(voWishListToCache)
+            SyncLock m_oWishLock
+                voWishListToCache = CType(Cache("Products"), WishList)
+                ' The cache entry may have been removed or never set, so the file is read instead.
+                If voWishListToCache Is Nothing Then
+                    voWishListToCache = Me.GetWishes
+                End If
+                voWishListToCache.Add(voOneProduct)
+                ' Saving before UnCache puts the new list in the cache, so the list box then shows the
+                ' added item.
+                Me.SaveWishes(voWishListToCache)
+            End SyncLock
             UnCache()
             txtProductName.Text = ""
             txtProductSN.Text = ""
@@ -57,15 +63,17 @@ Public Class WebForm1
     Public Sub UnCache()
         'Get the ArrayList from the Cache.  If it's empty, get the ArrayList from the Binary file
         Dim voWishes As WishList
-        voWishes = CType(Cache("Products"), WishList)
-        If voWishes Is Nothing Then
-            voWishes = Me.GetWishes
-        End If
+        SyncLock m_oWishLock
+            voWishes = CType(Cache("Products"), WishList)
+            If voWishes Is Nothing Then
+                voWishes = Me.GetWishes
+            End If
 
-        lstWishList.DataSource = voWishes
-        lstWishList.DataTextField = "Name"
-        lstWishList.DataValueField = "SerialNumber"
-        lstWishList.DataBind()
+            lstWishList.DataSource = voWishes
+            lstWishList.DataTextField = "Name"
+            lstWishList.DataValueField = "SerialNumber"
+            lstWishList.DataBind()
+        End SyncLock
 
     End Sub
 

@@ -54,11 +54,11 @@ Public Class Site
 End Class
 
 ''' <summary>
-''' The page as a browser holds it: each post carries back the hidden fields and the list boxes'
-''' selected items of the last page.
+''' The page as one user's browser holds it, on its own connection: each post carries back the
+''' hidden fields and the list boxes' selected items of the last page.
 ''' </summary>
 Public Class Page
-    Private Shared ReadOnly Client As New HttpClient()
+    Private ReadOnly Client As New HttpClient()
     Private ReadOnly Url As String
     Public Html As String
 

@@ -22,6 +22,11 @@ Public Class WebForm1Tests
         Assert.Contains("Desk", page.List("lstWishList"))
         Assert.Equal("", page.Text("txtProductName"))
         Assert.Equal("", page.Text("txtProductSN"))
+        ' Users adding at the same time: each add succeeds and none is lost.
+        Dim pages = Enumerable.Range(0, 20).Select(Function(i) New Page(Site.Url)).ToArray()
+        Threading.ThreadPool.SetMinThreads(pages.Length * 2, pages.Length * 2)
+        Task.WaitAll(pages.Select(Function(p, i) Task.Run(Sub() p.Add($"Pen{i}", $"23{i}"))).ToArray())
+        Assert.Empty(pages.Select(Function(p, i) $"Pen{i}").Except(New Page(Site.Url).List("lstWishList")))
     End Sub
 
     <Theory>

@@ -17,7 +17,7 @@
     <asp:RequiredFieldValidator id="reqfvSN" runat="server" ControlToValidate="txtProductSN"
       ErrorMessage="The serial number is required." Text="*" Display="Dynamic" />
     <asp:CustomValidator id="cvSN" runat="server" ControlToValidate="txtProductSN"
-      ErrorMessage="The serial number must be numeric." Text="*" Display="Dynamic" />
+      ErrorMessage="The serial number must be all digits." Text="*" Display="Dynamic" />
   </p>
   <p><asp:Button id="cmdEnter" runat="server" Text="Enter" /></p>
   <asp:ValidationSummary id="vsMain" runat="server" />

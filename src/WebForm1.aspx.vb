@@ -126,8 +126,8 @@ Public Class WebForm1
         Dim vnSN As String
 
         vnSN = args.Value
-        'Verify that the contents of the text box are all numeric
-        If IsNumeric(vnSN) Then
+        'Verify that the contents of the text box are all digits
+        If Not vnSN Like "*[!0-9]*" Then
             args.IsValid = True
         Else
             args.IsValid = False

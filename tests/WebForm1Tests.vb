@@ -32,7 +32,7 @@ Public Class WebForm1Tests
     <Theory>
     <InlineData("", "31", "The product name is required.")>
     <InlineData("Chair", "", "The serial number is required.")>
-    <InlineData("Chair", "12a", "The serial number must be numeric.")>
+    <InlineData("Chair", "12a", "The serial number must be all digits.")>
     Public Sub AnInvalidProductShowsTheSummaryAndAddsNothing(name As String, serialNumber As String, message As String)
         Dim page As New Page(Site.Url)
         Dim before = page.List("lstWishList")

@@ -123,11 +123,11 @@ Public Class WebForm1
     End Sub
 
     Private Sub cvSN_ServerValidate(ByVal source As System.Object, ByVal args As System.Web.UI.WebControls.ServerValidateEventArgs) Handles cvSN.ServerValidate
-        Dim vnSN As String
+        Dim vsSN As String
 
-        vnSN = args.Value
+        vsSN = args.Value
         'Verify that the contents of the text box are all digits
-        If Not vnSN Like "*[!0-9]*" Then
+        If Not vsSN Like "*[!0-9]*" Then
             args.IsValid = True
         Else
             args.IsValid = False

@@ -98,7 +98,7 @@ Public Class WebForm1
         Return voProductsFromFile
     End Function
 
-    Public Sub SaveWishes(ByVal voNewWish As WishList)
+    Public Sub SaveWishes(ByVal voWishes As WishList)
         'Create the serializer
         Dim voSerializer As New BinaryFormatter
 
@@ -106,10 +106,10 @@ Public Class WebForm1
         Dim voBinFileAccess As New FileStream(MapPath("WishList.bin"), _
                                               FileMode.Create)
         'Write the information in the Arraylist to the binary file in streaming formal
-        voSerializer.Serialize(voBinFileAccess, voNewWish)
+        voSerializer.Serialize(voBinFileAccess, voWishes)
         voBinFileAccess.Close()
         ' Runs only when the write did not throw, so a failed save leaves the cache as it was.
-        Cache("Products") = voNewWish
+        Cache("Products") = voWishes
     End Sub
 
     ''' <summary>
